@@ -18,6 +18,27 @@ Module Module1
     Public ErrorTitle As String
     Public HelpFile As String
     Public MyProcessID As Integer
+    Public HomeFolder As String
+    Public RuntimeFolder As String
+    Public TempFolder As String
+    Public UserDataPath As String
+    Public LocalINI As String
+    Public ComSpec As String
+    Public Const SERVICENAME As String = "CirrusPrint_1.0_Server"
+    Public Const SERVICEDESC As String = "CirrusPrint 1.0 Server"
+
+    Public Sub Initialize()
+        HomeFolder = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
+        RuntimeFolder = HomeFolder & "\rt"
+        TempFolder = Path.GetTempPath()
+        UserDataPath = Application.UserAppDataPath
+        ComSpec = Environment.GetEnvironmentVariable("ComSpec")
+    End Sub
+
+    ' parent of a registry key path: DirName("HKEY_CURRENT_USER\Software\a\b") gives "HKEY_CURRENT_USER\Software\a"
+    Public Function DirName(ByVal keypath As String) As String
+        Return Left(keypath, InStrRev(keypath, "\") - 1)
+    End Function
 
     Public Declare Unicode Function APIGetShortPathName Lib "kernel32.dll" Alias "GetShortPathNameW" (ByVal longPath As String, _
         <MarshalAs(UnmanagedType.LPTStr)> ByVal ShortPath As System.Text.StringBuilder, _
