@@ -45,9 +45,8 @@ Module Module1
         <MarshalAs(UnmanagedType.U4)> ByVal bufferSize As Integer) As Integer
 
     Public Function GetShortPathname(ByVal longname As String) As String
-        Dim sb As New System.Text.StringBuilder
-        sb.Length = 1024
-        APIGetShortPathName(longname, sb, sb.Length)
+        Dim sb As New System.Text.StringBuilder(1024)
+        APIGetShortPathName(longname, sb, sb.Capacity)
         Return sb.ToString
     End Function
 
