@@ -222,6 +222,7 @@ Module Module1
 
     Private srcfile As String    'source file
     Private srctext As String    'source text cache
+    Private srctime As Date      'source file's time when cached
     Public Function ReadINI(ByVal filename As String, ByVal section As String, ByVal name As String, Optional ByVal defval As String = "") As String
 
         Dim pos As Integer
@@ -233,13 +234,14 @@ Module Module1
         Dim u As Integer
 
         If File.Exists(filename) Then
-            If srcfile <> filename Then
+            If srcfile <> filename Or srctime <> File.GetLastWriteTime(filename) Then
                 content = vbCrLf & GetFile(filename)
             Else
                 content = srctext
             End If
             srcfile = filename
             srctext = content
+            srctime = File.GetLastWriteTime(filename)
         Else
             content = vbCrLf & filename
             srcfile = ""

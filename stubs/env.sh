@@ -17,9 +17,11 @@ fi
 if newer "$STUBS/bin/libkernel32.so" "$STUBS/kernel32"; then
     gcc -shared -fPIC -O2 -o "$STUBS/bin/libkernel32.so" "$STUBS/kernel32/GetShortPathNameW.c"
 fi
-for name in cmd net licserver; do cp "$STUBS/bin/standins.exe" "$STUBS/bin/$name.exe"; done
-cp "$STUBS/bin/standins.exe" "$INSTALL/rt/pxpreg.exe"
-cp "$STUBS/bin/cp10srun.exe" "$INSTALL/rt/cp10srun.exe"
+# a running program keeps its old file: the new one takes its place
+lay() { cmp -s "$1" "$2" || { rm -f "$2"; cp "$1" "$2"; }; }
+for name in cmd net licserver; do lay "$STUBS/bin/standins.exe" "$STUBS/bin/$name.exe"; done
+lay "$STUBS/bin/standins.exe" "$INSTALL/rt/pxpreg.exe"
+lay "$STUBS/bin/cp10srun.exe" "$INSTALL/rt/cp10srun.exe"
 
 export ComSpec="$STUBS/bin/cmd.exe"
 export LD_PRELOAD="$STUBS/bin/libkernel32.so"

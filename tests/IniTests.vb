@@ -17,6 +17,9 @@ Public Class IniTests
         Assert.Equal("d", Module1.ReadINI(f, "a", "path", "d"))
         Assert.Equal("d", Module1.ReadINI(f, "c", "port", "d"))
         Assert.Equal("port=2" & vbCrLf & "path=c:\\x\ny" & vbCrLf, Module1.ReadINI(f, "b", ""))
+        ' a file changed since it was last read is read again
+        Module1.WriteINI(f, "a", "port", "7")
+        Assert.Equal("7", Module1.ReadINI(f, "a", "port"))
     End Sub
 
     <Fact>

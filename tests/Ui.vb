@@ -15,6 +15,7 @@ Public Module Ui
     Public Sub RunMain(ByVal driver As Action(Of FormMain))
         Dim failure As Exception = Nothing
         Messages.Clear()
+        Module1.CurrentSSN = Nothing
         Dim thread As New Thread(
             Sub()
                 Dim boxes As New System.Windows.Forms.Timer With {.Interval = 50}
@@ -88,6 +89,11 @@ Public Module Ui
             Assert.True(p.WaitForExit(120000), "cp10s.exe " & switches & " did not end")
             Return p.ExitCode
         End Using
+    End Function
+
+    Public Function ServerRunning() As Boolean
+        Module1.Initialize()
+        Return Module1.IsServerRunning()
     End Function
 
     ' the licence state that the licence tool stand-in shows; Nothing removes it
