@@ -80,12 +80,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub DebugMode_ShowsTheDiagnosticMessages()
-        Module1.debugmode = True
-        Try
-            Ui.RunMain(Sub(f) Pump(100))
-        Finally
-            Module1.debugmode = False
-        End Try
+        Ui.RunMain(Sub(f) Pump(100), "-debug")
         Assert.Contains("never activated", Ui.Messages)
         Assert.Contains("expire=9999-99-99", Ui.Messages)
         Assert.Contains(Ui.Messages, Function(m) m.StartsWith(Environment.GetEnvironmentVariable("ComSpec") & " /c ") And m.Contains("pxpreg.exe -v >"))

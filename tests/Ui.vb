@@ -12,10 +12,15 @@ Public Module Ui
         Return Path.GetDirectoryName(GetType(FormMain).Assembly.Location)
     End Function
 
-    Public Sub RunMain(ByVal driver As Action(Of FormMain))
+    ' works a dialog (such as FormSvcInstall) once it is shown
+    Public DialogDriver As Action(Of Form)
+
+    ' runs Sub Main as a fresh start with these command-line switches
+    Public Sub RunMain(ByVal driver As Action(Of FormMain), Optional ByVal switches As String = "")
         Dim failure As Exception = Nothing
         Messages.Clear()
         Module1.CurrentSSN = Nothing
+        Module1.debugmode = False
         Dim thread As New Thread(
             Sub()
                 Dim boxes As New System.Windows.Forms.Timer With {.Interval = 50}
@@ -25,8 +30,7 @@ Public Module Ui
                 AddHandler go.Tick,
                     Sub()
                         Dim f As FormMain = Application.OpenForms.OfType(Of FormMain)().FirstOrDefault()
-                        ' Mono's Form raises Shown once Load has ended
-                        If f Is Nothing OrElse Not f.GetType().BaseType.GetField("shown_raised", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f) Then Return
+                        If f Is Nothing OrElse Not Shown(f) Then Return
                         go.Stop()
                         Try
                             Pump(300)
@@ -37,6 +41,9 @@ Public Module Ui
                         f.Close()
                     End Sub
                 go.Start()
+                ' My.Application is the program's own on each thread
+                GetType(ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                    .SetValue(cp10s.My.MyProject.Application, New ObjectModel.ReadOnlyCollection(Of String)(Split(switches, " ").Where(Function(a) a > "").ToList()))
                 Try
                     Module1.Main()
                 Catch ex As Exception
@@ -54,13 +61,23 @@ Public Module Ui
     Private Sub AnswerMessageBoxes(ByVal sender As Object, ByVal e As EventArgs)
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             Dim field = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            If TypeOf f Is FormSvcInstall And DialogDriver IsNot Nothing AndAlso Shown(f) Then
+                Dim work As Action(Of Form) = DialogDriver
+                DialogDriver = Nothing
+                work(f)
+            End If
             If field Is Nothing Or Not f.Visible Then Continue For
             Messages.Add(field.GetValue(f))
             Dim buttons = f.Controls.OfType(Of Button)()
-            Dim button As Button = If(buttons.FirstOrDefault(Function(b) b.DialogResult = Answer), buttons.First())
+            Dim button As Button = If(buttons.FirstOrDefault(Function(b) b.Text = Answer.ToString()), buttons.First())
             button.PerformClick()
         Next
     End Sub
+
+    ' Mono's Form raises Shown once Load has ended
+    Private Function Shown(ByVal f As Form) As Boolean
+        Return GetType(Form).GetField("shown_raised", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
+    End Function
 
     ' lets the window handle its events for a while
     Public Sub Pump(ByVal milliseconds As Integer)
