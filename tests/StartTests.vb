@@ -87,4 +87,13 @@ Public Class StartTests
         Assert.Contains(Ui.Messages, Function(m) m.StartsWith("current ssn=, systemid="))
     End Sub
 
+    <Fact>
+    Public Sub HelpAndManual_AreInTheInstallFolder()
+        Ui.RunMain(Sub(f) Pump(100))
+        Assert.Equal(Path.Combine(HomeFolder(), "cp10s_win.chm"), Replace(Module1.HelpFile, "\", "/"))
+        Assert.StartsWith("ITSF", File.ReadAllText(Module1.HelpFile))
+        Assert.Contains("/Main_Window.htm", File.ReadAllText(Module1.HelpFile))
+        Assert.StartsWith("%PDF-", File.ReadAllText(Path.Combine(HomeFolder(), "cp10s.pdf")))
+    End Sub
+
 End Class
