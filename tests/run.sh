@@ -5,6 +5,8 @@ set -e
 cd "$(dirname "$0")/.."
 dotnet build src/cp10s.vbproj
 dotnet build tests/cp10s.Tests.vbproj
+# a licence server stand-in of the tests' own, apart from one that a started control panel uses
+export LICSERVER_PORT=18285
 source stubs/env.sh "$PWD/tests/bin/Debug/net48"
 trap '[ -n "$LICSERVER_PID" ] && kill $LICSERVER_PID' EXIT
 dotnet test --no-build tests/cp10s.Tests.vbproj
