@@ -232,16 +232,18 @@ Module Module1
         Dim line As String
         Dim i As Integer
         Dim u As Integer
+        Dim filetime As Date
 
         If File.Exists(filename) Then
-            If srcfile <> filename Or srctime <> File.GetLastWriteTime(filename) Then
+            filetime = File.GetLastWriteTime(filename)
+            If srcfile <> filename Or srctime <> filetime Then
                 content = vbCrLf & GetFile(filename)
             Else
                 content = srctext
             End If
             srcfile = filename
             srctext = content
-            srctime = File.GetLastWriteTime(filename)
+            srctime = filetime
         Else
             content = vbCrLf & filename
             srcfile = ""

@@ -3,7 +3,6 @@
 # tests' install folder (the folder of cp10s.exe there), then runs the tests.
 set -e
 cd "$(dirname "$0")/.."
-dotnet build src/cp10s.vbproj
 dotnet build tests/cp10s.Tests.vbproj
 # a licence server stand-in of the tests' own, apart from one that a started control panel uses
 export LICSERVER_PORT=18285
