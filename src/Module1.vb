@@ -162,8 +162,8 @@ Module Module1
         itemname = ""
         Quoted = False
         BraceQuoted = False
-        Replace(Text, "\t", vbTab)
-        Replace(Text, "\n", vbCrLf)
+        Text = Replace(Text, "\t", vbTab)
+        Text = Replace(Text, "\n", vbCrLf)
 
         If dlm = "" Then
             Text = Replace(Text, vbTab, " ")
@@ -351,6 +351,8 @@ Module Module1
 
         content = TrimCRLF(TrimCRLF(before, 3) & vbCrLf & TrimCRLF(inside, 3) & vbCrLf & TrimCRLF(after, 3), 3) & vbCrLf
         PutFile(filename, content)
+        ' the next ReadINI reads the file again, even within the file time's resolution
+        srcfile = ""
 
     End Sub
 
@@ -525,7 +527,8 @@ Module Module1
                 dtg = Container
                 For Each dtgc In dtg.Columns
                     If dtgc.Name > "" Then
-                        dtgc.HeaderText = GetMsg(FormName, dtgc.Name)
+                        msg = GetMsg(FormName, dtgc.Name)
+                        If msg > "" Then dtgc.HeaderText = msg
                     End If
                 Next
 
@@ -1104,7 +1107,7 @@ Module Module1
             Catch ex As Exception
             End Try
             Threading.Thread.Sleep(2000)
-            p = Process.GetProcessesByName("cp10srun.exe")
+            p = Process.GetProcessesByName("cp10srun")
             If p.Length > 0 Then
                 For i = 0 To p.Length - 1
                     Try

@@ -43,12 +43,19 @@ Public Class IniTests
     End Sub
 
     <Fact>
-    Public Sub GetMsg_FallsBackToEnglishThenToTheDefault()
+    Public Sub GetMsgAndCaptions_FallBackToEnglishThenToTheDefault()
         Module1.MsgsFile = TempIni("[m]" & vbCrLf & "a=local" & vbCrLf)
         Module1.EngMsgsFile = TempIni("[m]" & vbCrLf & "a=english" & vbCrLf & "b=english b" & vbCrLf)
         Assert.Equal("local", Module1.GetMsg("m", "a"))
         Assert.Equal("english b", Module1.GetMsg("m", "b"))
         Assert.Equal("default", Module1.GetMsg("m", "c", "default"))
+        ' a grid column with no message keeps its designed header
+        Dim grid As New DataGridView
+        grid.Columns.Add("b", "B")
+        grid.Columns.Add("c", "Designed")
+        Module1.LoadCaptions(grid, "m")
+        Assert.Equal("english b", grid.Columns("b").HeaderText)
+        Assert.Equal("Designed", grid.Columns("c").HeaderText)
     End Sub
 
     <Fact>

@@ -20,6 +20,16 @@ Public Class ServerTests
         Assert.DoesNotContain(first, Process.GetProcessesByName("cp10srun").Select(Function(p) p.Id))
         Assert.Equal(0, RunProgram("-stop"))
         Assert.False(ServerRunning())
+        ' a server that does not answer the die file is killed
+        RunProgram("-start")
+        Dim hung As Process = Process.GetProcessesByName("cp10srun").First(Function(p) p.MainModule.FileName.StartsWith(HomeFolder()))
+        Process.Start("kill", "-STOP " & hung.Id).WaitForExit()
+        Try
+            Assert.Equal(0, RunProgram("-stop"))
+            Assert.False(ServerRunning())
+        Finally
+            If Not hung.HasExited Then hung.Kill()
+        End Try
     End Sub
 
     <Fact>
