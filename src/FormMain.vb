@@ -9,26 +9,28 @@ Public Class FormMain
 
         ' The tick runs at once so the toolbar and grids are current on activation, not one timer
         ' interval later. Activated fires each time the form regains focus, so the INI values
-        ' below are re-read every time.
+        ' below are re-read every time, unless Save is enabled by edits not yet saved.
         TimerStatus.Enabled = True
         TimerStatus_Tick(TimerStatus, Nothing)
 
-        txtClientPort.Text = ReadINI(HomeFolder + "\cp10s.ini", "service", "port")
-        If ReadINI(HomeFolder + "\cp10s.ini", "service", "secure") = "1" Then
-            chkClientSecure.Checked = True
-        Else
-            chkClientSecure.Checked = False
-        End If
+        If Not btnSaveConfig.Enabled Then
+            txtClientPort.Text = ReadINI(HomeFolder + "\cp10s.ini", "service", "port")
+            If ReadINI(HomeFolder + "\cp10s.ini", "service", "secure") = "1" Then
+                chkClientSecure.Checked = True
+            Else
+                chkClientSecure.Checked = False
+            End If
 
-        txtHttpdPort.Text = ReadINI(HomeFolder + "\cp10s.ini", "httpd", "port")
-        If ReadINI(HomeFolder + "\cp10s.ini", "httpd", "secure") = "1" Then
-            chkHttpdSecure.Checked = True
-        Else
-            chkHttpdSecure.Checked = False
+            txtHttpdPort.Text = ReadINI(HomeFolder + "\cp10s.ini", "httpd", "port")
+            If ReadINI(HomeFolder + "\cp10s.ini", "httpd", "secure") = "1" Then
+                chkHttpdSecure.Checked = True
+            Else
+                chkHttpdSecure.Checked = False
+            End If
+            ' Setting the port boxes and check boxes above fires their change handlers, which enable
+            ' Save. This line must stay after them so a fresh load does not look like an unsaved edit.
+            btnSaveConfig.Enabled = False
         End If
-        ' Setting the port boxes and check boxes above fires their change handlers, which enable
-        ' Save. This line must stay after them so a fresh load does not look like an unsaved edit.
-        btnSaveConfig.Enabled = False
         EnableButtons()
     End Sub
 
@@ -274,7 +276,7 @@ Public Class FormMain
                                         Else
                                             'Add new row to grid
                                             Dim NewRow As New DataGridViewRow
-                                            NewRow.CreateCells(GridConnections)
+                                            NewRow.CreateCells(GridStats)
                                             For ii = 0 To Items.GetUpperBound(0)
                                                 NewRow.Cells(ii).Value = Items(ii)
                                             Next
@@ -312,6 +314,8 @@ Public Class FormMain
         btnStop.Enabled = False
         btnServiceInstall.Enabled = False
         btnServiceUninstall.Enabled = False
+        ' Disabled until the first activation reads the INI values; from then on it shows unsaved edits.
+        btnSaveConfig.Enabled = False
         Dim tmpSystemID As String = ""
         Dim tmpMachineClass As String = ""
         GetSystemID(tmpSystemID, tmpMachineClass)
@@ -358,11 +362,14 @@ Public Class FormMain
                                          ByVal e As System.EventArgs) Handles txtHttpdPort.TextChanged
 
         If IsNumeric(txtHttpdPort.Text) Then
-            ' Accepts 1025 to 65535. It only enables Save; an out-of-range value leaves the button
-            ' as it was.
-            If (CInt(txtHttpdPort.Text) > 1024) And (CInt(txtHttpdPort.Text) < 65536) Then
+            ' Accepts 1025 to 65535; any other value disables Save.
+            If (CDbl(txtHttpdPort.Text) > 1024) And (CDbl(txtHttpdPort.Text) < 65536) Then
                 btnSaveConfig.Enabled = True
+            Else
+                btnSaveConfig.Enabled = False
             End If
+        Else
+            btnSaveConfig.Enabled = False
         End If
 
 
@@ -377,6 +384,8 @@ Public Class FormMain
                                           ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkServerINI.LinkClicked
         INIEditor = Process.Start(HomeFolder + "\cp10s.ini")
         AddHandler INIEditor.Exited, AddressOf INIEditorExit
+        ' Exited is raised on the form's thread, which owns the boxes that the handler sets.
+        INIEditor.SynchronizingObject = Me
         ' Exited is raised only when EnableRaisingEvents is set.
         INIEditor.EnableRaisingEvents = True
     End Sub
@@ -515,9 +524,13 @@ Public Class FormMain
                                           ByVal e As System.EventArgs) Handles txtClientPort.TextChanged
 
         If IsNumeric(txtClientPort.Text) Then
-            If (CInt(txtClientPort.Text) > 1024) And (CInt(txtClientPort.Text) < 65536) Then
+            If (CDbl(txtClientPort.Text) > 1024) And (CDbl(txtClientPort.Text) < 65536) Then
                 btnSaveConfig.Enabled = True
+            Else
+                btnSaveConfig.Enabled = False
             End If
+        Else
+            btnSaveConfig.Enabled = False
         End If
 
     End Sub

@@ -110,7 +110,7 @@ Public Class ServerTests
                     Assert.Equal("8285", f.txtHttpdPort.Text)
                     Assert.False(f.chkHttpdSecure.Checked)
                     Assert.False(f.btnSaveConfig.Enabled)
-                    For Each port As String In {"1024", "65536", "80a", ""}
+                    For Each port As String In {"1024", "65536", "80a", "", "99999999999"}
                         f.txtHttpdPort.Text = port
                         f.txtClientPort.Text = port
                         Assert.False(f.btnSaveConfig.Enabled, port)
@@ -124,6 +124,15 @@ Public Class ServerTests
                     Next
                     f.txtHttpdPort.Text = "8300"
                     f.chkHttpdSecure.Checked = True
+                    ' unsaved edits outlast a switch to another window and back
+                    Using other As New Form
+                        other.Show()
+                        Pump(500)
+                        f.Activate()
+                        Pump(500)
+                    End Using
+                    Assert.Equal("8300", f.txtHttpdPort.Text)
+                    Assert.True(f.btnSaveConfig.Enabled)
                     f.btnSaveConfig.PerformClick()
                     Assert.False(f.btnSaveConfig.Enabled)
                 End Sub)
