@@ -1,8 +1,6 @@
-Imports System.Web
-
 Public Class FormMain
 
-    Dim INIEditor As New Process
+    Dim INIEditor As Process
 
     Private Sub FormMain_Activated(ByVal sender As Object, _
                                    ByVal e As System.EventArgs) Handles Me.Activated

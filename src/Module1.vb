@@ -231,7 +231,6 @@ Module Module1
         Dim list() As String
         Dim line As String
         Dim i As Integer
-        Dim u As Integer
         Dim filetime As Date
 
         If File.Exists(filename) Then
@@ -298,7 +297,6 @@ Module Module1
         Dim p1 As String
         Dim p2 As String
         Dim i As Integer
-        Dim u As Integer
         Dim pos As Integer
 
         content = vbCrLf & GetFile(filename)
@@ -358,10 +356,8 @@ Module Module1
 
     Public Function GetFile(ByVal filename As String) As String
 
-        Dim iso As Encoding = isoLatin1
-
         If File.Exists(filename) Then
-            Return iso.GetString(File.ReadAllBytes(filename))
+            Return isoLatin1.GetString(File.ReadAllBytes(filename))
         Else
             Return ""
         End If
@@ -370,9 +366,7 @@ Module Module1
 
     Public Sub PutFile(ByVal filename As String, ByVal content As String)
 
-        Dim iso As Encoding = isoLatin1
-
-        File.WriteAllBytes(filename, iso.GetBytes(content))
+        File.WriteAllBytes(filename, isoLatin1.GetBytes(content))
 
     End Sub
 
@@ -420,10 +414,8 @@ Module Module1
         Dim k As Microsoft.Win32.RegistryKey
         Dim v As String
         Dim a() As String
-        Dim t As Integer
         Dim th As Integer
         Dim tw As Integer
-        Dim ctl As Control
         Dim ex As Exception
 
         If subid > "" Then subid = "-" & subid
@@ -468,9 +460,6 @@ Module Module1
 
     Public Sub LoadCaptions(ByRef Container As Control, ByVal FormName As String)
 
-        Dim msgFile As String
-        Dim ctrlname As String
-        Dim msgname As String
         Dim msg As String
         Dim ctl As Control
         Dim toolTip As String
@@ -479,11 +468,8 @@ Module Module1
         Dim tsi As ToolStripItem
         Dim dtg As DataGridView
         Dim dtgc As DataGridViewColumn
-        Dim switchitem As String
 
-        msgFile = MsgsFile
         msg = ""
-        msgname = ""
         toolTip = ""
 
         If Container.Name > "" Then
@@ -493,8 +479,7 @@ Module Module1
 
             toolTip = GetMsg(FormName, Container.Name & "_tip")
             If toolTip > "" Then
-                ctrlname = TypeName(Container).ToLower()
-                If ctrlname = "toolstripbutton" Then
+                If TypeName(Container).ToLower() = "toolstripbutton" Then
                     tsb = New ToolStripButton
                     tsb.ToolTipText = toolTip
                 End If
@@ -506,8 +491,7 @@ Module Module1
             LoadCaptions(ctl, FormName)
         Next
 
-        switchitem = TypeName(Container).ToLower()
-        Select Case switchitem
+        Select Case TypeName(Container).ToLower()
 
             Case "toolstrip", "menustrip", "statusstrip", "contextmenustrip"
                 ts = Container
@@ -1128,7 +1112,6 @@ Module Module1
         If name = "" Then name = SERVICENAME
         If IsServerRunning() Then StopServer(name)
 
-        program = ""
         program = """" & HomeFolder & "\rt\cp10srun.exe"""
         program = program & " -u "
         program = program & " """ & name & """"
@@ -1145,7 +1128,6 @@ Module Module1
 
         If IsServerRunning() Then StopServer()
 
-        program = ""
         program = """" & HomeFolder & "\rt\cp10srun.exe"""
         program = program & " -i "
         program = program & """" & HomeFolder & "\rt\runtime.ini" & """"
