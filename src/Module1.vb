@@ -433,7 +433,7 @@ Module Module1
                 .Top = Val(a(1))
                 .Width = Val(a(2))
                 .Height = Val(a(3))
-                If Val(a(4)) <> 1 Then
+                If Val(a(4)) <> FormWindowState.Minimized Then
                     .WindowState = Val(a(4))
                 End If
             End With
@@ -1047,12 +1047,11 @@ Module Module1
 
     Public Function IsServerRunning() As Boolean
 
-
         Dim p As Process
         Dim result As Boolean = False
 
         ' only do it if it is running from this installation (or moved to a new location on windows)
-        For Each p In Process.GetProcessesByName(Replace("cp10srun.exe", ".exe", ""))
+        For Each p In Process.GetProcessesByName("cp10srun")
             Try
                 If p.MainModule.FileName.ToLower.StartsWith(HomeFolder.ToLower) Then
                     result = True
@@ -1148,7 +1147,7 @@ Module Module1
 
     End Sub
 
-    Public Function IsService(Optional ByVal name As String = "") As Object
+    Public Function IsService(Optional ByVal name As String = "") As Boolean
         Dim r As Microsoft.Win32.RegistryKey
         Dim key As Microsoft.Win32.RegistryKey
         Dim result As Boolean = False
