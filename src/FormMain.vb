@@ -209,8 +209,7 @@ Public Class FormMain
                             Else
                                 For li As Integer = 1 To lc
                                     ' Blank lines are skipped and do not use up a row index.
-                                    If Lines(li) = "" Then
-                                    Else
+                                    If Lines(li) <> "" Then
                                         Dim Items() As String = Lines(li).Split(vbTab)
                                         ' Existing rows are overwritten in place. New rows are
                                         ' added only past the end. Surplus rows are removed after
@@ -263,8 +262,7 @@ Public Class FormMain
                                 .Rows.Clear()
                             Else
                                 For li As Integer = 1 To lc
-                                    If Lines(li) = "" Then
-                                    Else
+                                    If Lines(li) <> "" Then
                                         Dim Items() As String = Lines(li).Split(vbTab)
                                         If rowNum < .Rows.Count Then
                                             'Change existing row
@@ -427,11 +425,11 @@ Public Class FormMain
         End If
         txtLicLiveK1.Text = K1
         txtLicLiveK2.Text = K2
-        Dim SN As String = ""
-        Dim SU As String = ""
-        Dim SD As String = ""
+        Dim LicInstalled As String = ""
+        Dim LicActivated As String = ""
+        Dim LicSN As String = ""
         ' Only K3 is used; the other outputs are discarded.
-        ReadLicFile(SN, SU, SD, K3)
+        ReadLicFile(LicInstalled, LicActivated, LicSN, K3)
         txtLicLiveK3.Text = K3
         ' All three key boxes must be non-empty by now, or the button stays disabled and
         ' PerformClick has no effect.
@@ -449,10 +447,10 @@ Public Class FormMain
         GetActivationKeys(txtSN.Text, txtPIN.Text, True, K1, K2)
         txtLicLiveK1.Text = K1
         txtLicLiveK2.Text = K2
-        Dim SN As String = ""
-        Dim SU As String = ""
-        Dim SD As String = ""
-        ReadLicFile(SN, SU, SD, K3)
+        Dim LicInstalled As String = ""
+        Dim LicActivated As String = ""
+        Dim LicSN As String = ""
+        ReadLicFile(LicInstalled, LicActivated, LicSN, K3)
         txtLicLiveK3.Text = K3
         btnLicLiveManual.PerformClick()
     End Sub
